@@ -67,9 +67,9 @@ Partial Public Class frmmain
         Dim ss$
         Try
 
-            ' Paths starting with a backslash resolve from the root of the current drive. -F F
-            ' turns off low-complexity filtering.
-            ss = """\blast\blastall"" -p " + PValue.SelectedItem + " -d " + QuoteArg(LocalDB.Text) + " -i " + QuoteArg(QFile.Text) + " -o " + "\blast\test.out" + " -F F "
+            ' Paths starting with a slash or backslash resolve from the root of the current drive.
+            ' -F F turns off low-complexity filtering.
+            ss = """/blast/blastall"" -p " + PValue.SelectedItem + " -d " + QuoteArg(LocalDB.Text) + " -i " + QuoteArg(QFile.Text) + " -o " + "\blast\test.out" + " -F F "
             ' Shell returns without waiting, so test.out may be incomplete right after this
             ' call.
             Shell(ss, AppWinStyle.NormalFocus)
@@ -87,7 +87,7 @@ Partial Public Class frmmain
     Private Sub format_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles format.Click
         Try
             ' -p F formats a nucleotide database; -o T parses sequence IDs.
-            Dim filePath$ = """\blast\formatdb"" -i " & QuoteArg(LocalDB.Text) & " -p F -o T"
+            Dim filePath$ = """/blast/formatdb"" -i " & QuoteArg(LocalDB.Text) & " -p F -o T"
 
             Shell(filePath$, AppWinStyle.NormalFocus)
         Catch e1 As IOException

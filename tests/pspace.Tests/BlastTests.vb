@@ -1,0 +1,36 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+
+Public Class BlastTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.CloseAll()
+    End Sub
+
+    <Fact>
+    Public Sub FormatdbThenBlastReportsTheMatchingEstsInLegacyLayout()
+        Dim folder = Samples.NewFolder()
+        Dim db = Path.Combine(folder, "ests.fa")
+        File.WriteAllText(db, Samples.Ests)
+        File.Delete("/blast/test.out")
+        Dim main = Ui.Login()
+
+        main.LocalDB.Text = db
+        Assert.Empty(Ui.Press(main.format))
+        Ui.WaitFor(Function() File.Exists(db & ".nin") AndAlso Process.GetProcessesByName("makeblastdb").Length = 0)
+        Assert.True(File.Exists(db & ".nsq"))
+
+        main.QFile.Text = Samples.WriteReference(folder)
+        Assert.Equal({"Are you sure that you enterend BLAST parameters"}, Ui.Press(main.BlastB))
+        Ui.WaitFor(Function() File.Exists("/blast/test.out"))
+        Dim report = File.ReadAllLines("/blast/test.out")
+        Assert.Equal({">gi|1001|gb|est1| forward", ">gi|1002|gb|est2| reverse"},
+                     report.Where(Function(l) l.StartsWith(">")).OrderBy(Function(l) l))
+        Dim aligned = report.Where(Function(l) Regex.IsMatch(l, "^(Query|Sbjct)[^=]")).ToArray()
+        Assert.NotEmpty(aligned)
+        Assert.All(aligned, Sub(l) Assert.Matches("^(Query|Sbjct): \d+ +[ACGT-]+ \d+$", l))
+        Assert.Contains(aligned, Function(l) Regex.IsMatch(l, "^Sbjct: 70 +TGTTGG[ACGT]+ 11$"))
+    End Sub
+
+End Class

@@ -1,0 +1,27 @@
+''' <summary>
+''' A reference gene and ESTs cut from it: est1 is bases 11 to 90 with base 41 changed, est2 the
+''' reverse complement of bases 41 to 110, est3 unrelated.
+''' </summary>
+Module Samples
+
+    Public Const Reference As String = "GCTAAAGACAATTACATAACATACACGTCAGCACGAAACTTGTTGGCCCAGTGTGAATCGCTTAAGGGTTAAGTAAGTGTGATGCATACGCCTTTACTTGCTGTGTCCACCCCATCGGAC"
+
+    Public Const Ests As String =
+        ">gi|1001|gb|est1| forward" & vbLf & "ATTACATAACATACACGTCAGCACGAAACTAGTTGGCCCAGTGTGAATCGCTTAAGGGTTAAGTAAGTGTGATGCATACG" & vbLf &
+        ">gi|1002|gb|est2| reverse" & vbLf & "GTGGACACAGCAAGTAAAGGCGTATGCATCACACTTACTTAACCCTTAAGCGATTCACACTGGGCCAACA" & vbLf &
+        ">gi|1003|gb|est3| unrelated" & vbLf & "TGGCATTTTTATTACACTCAGAAACAGAACTCGGGTAATTTTGACAGGTCACGCAGAGGCGCGCCCTCCTGAAGTGCGTGGACACTCGCT" & vbLf
+
+    ''' <summary>Writes the reference as a FASTA file in 60-base lines and returns its path.</summary>
+    Function WriteReference(ByVal folder As String) As String
+        Dim path = IO.Path.Combine(folder, "gene.fa")
+        IO.File.WriteAllText(path, ">gene reference" & vbLf & Reference.Substring(0, 60) & vbLf & Reference.Substring(60) & vbLf)
+        Return path
+    End Function
+
+    Function NewFolder() As String
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "pspace-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+End Module
