@@ -32,7 +32,7 @@ Partial Public Class frmmain
         SaveF = ""
 
         ' An empty file makes LineInput throw EndOfStreamException, an IOException, so it also
-        ' reports file not found.
+        ' reports file not found once its file is closed.
         Try
             FileOpen(1, test_f, OpenMode.Input)
             tempLine = LineInput(1)
@@ -48,6 +48,7 @@ Partial Public Class frmmain
             FileClose(1)
             Query.Text = SaveF
         Catch e1 As IOException
+            FileClose(1)
             MessageBox.Show("Error, file not found!!!")
         End Try
 

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Drives the program's screens as a user does: starts at the welcome screen, waits for the
-''' window manager to activate the screen that a button opens, and answers the message boxes and
-''' dialogs that a button shows, keeping what they said.
+''' window manager to activate the screen that a button opens, answers the message boxes and
+''' dialogs that a button shows, keeping what they said, and reads the pages it writes.
 ''' </summary>
 Module Ui
 
@@ -37,13 +37,23 @@ Module Ui
         Return CType(CObj(Form.ActiveForm), T)
     End Function
 
+    ''' <summary>Presses a button and returns what the message boxes and dialogs it opens said.</summary>
+    Function Press(ByVal button As Button) As List(Of String)
+        Return Answer(button, AddressOf button.PerformClick)
+    End Function
+
+    ''' <summary>Types a whole value into a box and returns what the message boxes said.</summary>
+    Function Type(ByVal box As TextBox, ByVal text As String) As List(Of String)
+        Return Answer(box, Sub() box.Text = text)
+    End Function
+
     ''' <summary>
-    ''' Presses a button once its screen is the active one, as a user's click makes it, and closes
-    ''' each message box or dialog the click opens, returning their texts in order: a message
+    ''' Acts on a control once its screen is the active one, as a user's click makes it, and closes
+    ''' each message box or dialog that opens meanwhile, returning their texts in order: a message
     ''' box's message, a dialog's title.
     ''' </summary>
-    Function Press(ByVal button As Button) As List(Of String)
-        WaitFor(Function() Form.ActiveForm Is button.FindForm())
+    Function Answer(ByVal control As Control, ByVal act As Action) As List(Of String)
+        WaitFor(Function() Form.ActiveForm Is control.FindForm())
         Dim said As New List(Of String)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
@@ -58,12 +68,22 @@ Module Ui
             End Sub
         timer.Start()
         Try
-            button.PerformClick()
+            act()
         Finally
             timer.Stop()
             timer.Dispose()
         End Try
         Return said
+    End Function
+
+    ''' <summary>
+    ''' The lines of a page that the program wrote, as a browser shows them: tags dropped, each
+    ''' nbsp a space and each block character a "#".
+    ''' </summary>
+    Function Page(ByVal path As String) As List(Of String)
+        Return IO.File.ReadAllLines(path).
+            Select(Function(l) Text.RegularExpressions.Regex.Replace(l.Replace("&nbsp", " ").Replace("&#143", "#"), "<[^>]*>", "")).
+            Where(Function(l) l.Trim() <> "").ToList()
     End Function
 
     ''' <summary>Closes every screen a test opened.</summary>
