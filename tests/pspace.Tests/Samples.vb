@@ -18,6 +18,14 @@ Module Samples
         Return path
     End Function
 
+    ''' <summary>
+    ''' Puts report.out where the program reads the BLAST report: the ESTs above and est5, whose
+    ''' bases 1 to 20 run forward and 31 to 50 backward. est2 has a gap in the query.
+    ''' </summary>
+    Sub WriteReport()
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "report.out"), "/blast/test.out", True)
+    End Sub
+
     Function NewFolder() As String
         Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "pspace-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)

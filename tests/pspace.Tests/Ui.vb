@@ -31,6 +31,14 @@ Module Ui
         Return Shown(Of frmmain)()
     End Function
 
+    ''' <summary>Logs in, loads the reference as the query and goes on to the multiple alignment.</summary>
+    Function OpenMultall() As multall
+        Dim main = Login()
+        main.QFile.Text = Samples.WriteReference(Samples.NewFolder())
+        Press(main.MuktAllB)
+        Return Shown(Of multall)()
+    End Function
+
     ''' <summary>The screen of type T, once it is the active one.</summary>
     Function Shown(Of T As Form)() As T
         WaitFor(Function() TypeOf Form.ActiveForm Is T)
@@ -82,7 +90,7 @@ Module Ui
     ''' </summary>
     Function Page(ByVal path As String) As List(Of String)
         Return IO.File.ReadAllLines(path).
-            Select(Function(l) Text.RegularExpressions.Regex.Replace(l.Replace("&nbsp", " ").Replace("&#143", "#"), "<[^>]*>", "")).
+            Select(Function(l) Text.RegularExpressions.Regex.Replace(l.Replace("&nbsp", " ").Replace("&#143", "#"), "<[A-Za-z/][^>]*>", "")).
             Where(Function(l) l.Trim() <> "").ToList()
     End Function
 
