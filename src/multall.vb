@@ -177,8 +177,9 @@ Partial Public Class multall
 
                 tempresult = True
                 If Microsoft.VisualBasic.Left(look_for1, 11) = " Identities" Then
-                    ' Only digits after "/" are kept. The line always starts with a space (checked
-                    ' above), which clears nco before any digit even when it was left True.
+                    ' Only digits after the first "/" are kept, so a ", Gaps = 2/50 (4%)" part is
+                    ' not read. The line always starts with a space (checked above), which clears nco
+                    ' before any digit even when it was left True.
                     ' Example: " Identities = 45/50 (90%)" gives naswer 50 and, from the
                     ' parenthesis, nccmin 90.
                     For x = 1 To Len(look_for1)
@@ -193,7 +194,7 @@ Partial Public Class multall
                         If nco And Not Char.IsDigit(CChar(ibase)) Then
                             nco = False
                         End If
-                        If ibase = "/" Then
+                        If ibase = "/" And mseq(psn + 1) = "" Then
                             nco = True
                         End If
                     Next

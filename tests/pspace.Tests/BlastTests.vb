@@ -2,11 +2,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 
 Public Class BlastTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Ui.CloseAll()
-    End Sub
+    Inherits ScreenTest
 
     <Fact>
     Public Sub FormatdbThenBlastReportsTheMatchingEstsInLegacyLayout()

@@ -1,9 +1,5 @@
 Public Class LoginTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Ui.CloseAll()
-    End Sub
+    Inherits ScreenTest
 
     <Fact>
     Public Sub WrongPasswordCountsTrailsThenRightOneOpensMain()

@@ -1,11 +1,7 @@
 Imports System.IO
 
 Public Class MainScreenTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Ui.CloseAll()
-    End Sub
+    Inherits ScreenTest
 
     <Fact>
     Public Sub ImportShowsTheHeaderAndTheJoinedSequenceAndResetEmptiesTheBox()

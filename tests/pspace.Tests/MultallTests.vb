@@ -2,18 +2,14 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 
 Public Class MultallTests
-    Implements IDisposable
+    Inherits ScreenTest
 
     ''' <summary>The rows of report.out's hits as the alignment pages show them.</summary>
     Private Shared ReadOnly Rows As String() = {
         "1 99  ---> 1001 ----------ATTACATAACATACACGTCAGCACGAAACTAGTTGGCCCAGTGTGAATCGCTTAAGGGTTAAGTAAGTGTGATGCATACG------------------------------",
         "2 97  <--- 1002 ----------------------------------------TGTTGGCCCAGTGTGAATCGCTTAAGGGTTAAGTAAGTGTGATGCATACGCCTTAACTTGCTGTGTCCAC----------",
-        "3 95  ---> 1004 ------------------------------------------------------------CTTAAGGGTCAAGTAAGTGTGATGCATACGCCTTAACTTGCTGTGTCCAACCCATCGGAC",
+        "3 93  ---> 1004 ------------------------------------------------------------CTTAAGGGTCAAGTAAGTGTGATGCATACGCCTTAACTTGCTGTGTCCAACCCATCGGAC",
         "4 100 ---> 1005 GCTAAAGACAATTACATAAC----------GCACGAAACTTGTTGGCCCA----------------------------------------------------------------------"}
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Ui.CloseAll()
-    End Sub
 
     Private Function ListedAndSelected() As multall
         Samples.WriteReport()
@@ -58,7 +54,7 @@ Public Class MultallTests
     <Fact>
     Public Sub MsaWritesTheReferenceAndTheHitsAboveTheSimilarityLimitWithTheExceptions()
         Dim m = ListedAndSelected()
-        Ui.Type(m.sim_l, "95")
+        Ui.Type(m.sim_l, "93")
         Ui.Type(m.TextBox2, "10")
         Assert.Equal({" end of Multiple alignment "}, Ui.Press(m.MSA))
         Assert.Equal({"nosim dir  gene " & Samples.Reference, Rows(0), Rows(1), Rows(3),
@@ -73,7 +69,8 @@ Public Class MultallTests
     Public Sub GroupPutsHitsThatShareADifferenceTogetherAfterMsa()
         Dim m = ListedAndSelected()
         Ui.Type(m.sim_l, "0")
-        Ui.Type(m.min_p, "0")
+        ' One shared difference is more than 1% of est2's 71 bases and of est4's 61.
+        Ui.Type(m.min_p, "1")
         Ui.Type(m.SSTART, "0")
         Ui.Press(m.MSA)
         Assert.Equal({" end of grouping "}, Ui.Press(m.groups))

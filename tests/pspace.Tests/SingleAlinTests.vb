@@ -2,11 +2,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 
 Public Class SingleAlinTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Ui.CloseAll()
-    End Sub
+    Inherits ScreenTest
 
     ''' <summary>Goes on from the multiple alignment with Next and lists the hits.</summary>
     Private Function Listed(ByVal m As multall) As single_alin
