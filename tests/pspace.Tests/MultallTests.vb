@@ -4,13 +4,6 @@ Imports System.Text.RegularExpressions
 Public Class MultallTests
     Inherits ScreenTest
 
-    ''' <summary>The rows of report.out's hits as the alignment pages show them.</summary>
-    Private Shared ReadOnly Rows As String() = {
-        "1 99  ---> 1001 ----------ATTACATAACATACACGTCAGCACGAAACTAGTTGGCCCAGTGTGAATCGCTTAAGGGTTAAGTAAGTGTGATGCATACG------------------------------",
-        "2 97  <--- 1002 ----------------------------------------TGTTGGCCCAGTGTGAATCGCTTAAGGGTTAAGTAAGTGTGATGCATACGCCTTAACTTGCTGTGTCCAC----------",
-        "3 93  ---> 1004 ------------------------------------------------------------CTTAAGGGTCAAGTAAGTGTGATGCATACGCCTTAACTTGCTGTGTCCAACCCATCGGAC",
-        "4 100 ---> 1005 GCTAAAGACAATTACATAAC----------GCACGAAACTTGTTGGCCCA----------------------------------------------------------------------"}
-
     Private Function ListedAndSelected() As multall
         Samples.WriteReport()
         Dim m = Ui.OpenMultall()
@@ -57,7 +50,11 @@ Public Class MultallTests
         Ui.Type(m.sim_l, "93")
         Ui.Type(m.TextBox2, "10")
         Assert.Equal({" end of Multiple alignment "}, Ui.Press(m.MSA))
-        Assert.Equal({"nosim dir  gene " & Samples.Reference, Rows(0), Rows(1), Rows(3),
+        ' est4, at 93, is left out.
+        Assert.Equal({"nosim dir  gene " & Samples.Reference,
+                      "1 99  ---> 1001 ----------ATTACATAACATACACGTCAGCACGAAACTAGTTGGCCCAGTGTGAATCGCTTAAGGGTTAAGTAAGTGTGATGCATACG------------------------------",
+                      "2 97  <--- 1002 ----------------------------------------TGTTGGCCCAGTGTGAATCGCTTAAGGGTTAAGTAAGTGTGATGCATACGCCTTAACTTGCTGTGTCCAC----------",
+                      "4 100 ---> 1005 GCTAAAGACAATTACATAAC----------GCACGAAACTTGTTGGCCCA----------------------------------------------------------------------",
                       "**************************** EXCEPTIONS*************************************",
                       "exception ocurred at est  4 which has standard number of 1005"},
                      Ui.Page("/output.html").Skip(3))

@@ -19,8 +19,9 @@ Module Samples
     End Function
 
     ''' <summary>
-    ''' Puts report.out where the program reads the BLAST report: the ESTs above and est5, whose
-    ''' bases 1 to 20 run forward and 31 to 50 backward. est2 has a gap in the query.
+    ''' Puts report.out where the program reads the BLAST report: est1 as above, est2 as above with
+    ''' base 95 changed, est4 (bases 61 to 120, three bases changed) and est5, whose bases 1 to 20
+    ''' run forward and 31 to 50 backward. est2 and est4 have a gap in the query.
     ''' </summary>
     Sub WriteReport()
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "report.out"), "/blast/test.out", True)
