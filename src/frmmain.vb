@@ -69,8 +69,8 @@ Partial Public Class frmmain
         Try
 
             ' Paths starting with a slash or backslash resolve from the root of the current drive.
-            ' -F F turns off low-complexity filtering.
-            ss = """/blast/blastall"" -p " + PValue.SelectedItem + " -d " + QuoteArg(LocalDB.Text) + " -i " + QuoteArg(QFile.Text) + " -o " + "\blast\test.out" + " -F F "
+            ' -F F turns off low-complexity filtering; -e passes the Expectation Value.
+            ss = """/blast/blastall"" -p " + PValue.SelectedItem + " -d " + QuoteArg(LocalDB.Text) + " -i " + QuoteArg(QFile.Text) + " -o " + "\blast\test.out" + " -F F -e " + EValue.Text
             ' Shell returns without waiting, so test.out may be incomplete right after this
             ' call.
             Shell(ss, AppWinStyle.NormalFocus)

@@ -5,7 +5,7 @@ Public Class BlastTests
     Inherits ScreenTest
 
     <Fact>
-    Public Sub FormatdbThenBlastReportsTheMatchingEstsInLegacyLayout()
+    Public Sub FormatdbThenBlastReportsTheMatchingEstsBelowTheExpectationValueInLegacyLayout()
         Dim folder = Samples.NewFolder()
         Dim db = Path.Combine(folder, "ests.fa")
         File.WriteAllText(db, Samples.Ests)
@@ -27,6 +27,13 @@ Public Class BlastTests
         Assert.NotEmpty(aligned)
         Assert.All(aligned, Sub(l) Assert.Matches("^(Query|Sbjct): \d+ +[ACGT-]+ \d+$", l))
         Assert.Contains(aligned, Function(l) Regex.IsMatch(l, "^Sbjct: 70 +TGTTGG[ACGT]+ 11$"))
+
+        ' est1 scores about 2e-38 and est2 about 1e-34: a stricter value leaves est1 alone.
+        File.Delete("/blast/test.out")
+        main.EValue.Text = "1e-36"
+        Ui.Press(main.BlastB)
+        Ui.WaitFor(Function() File.Exists("/blast/test.out"))
+        Assert.Equal({">gi|1001|gb|est1| forward"}, File.ReadAllLines("/blast/test.out").Where(Function(l) l.StartsWith(">")))
     End Sub
 
 End Class
