@@ -110,6 +110,7 @@ Partial Public Class frmmain
             If openDlg.ShowDialog() = DialogResult.OK Then
                 If openDlg.ReadOnlyChecked = rhs Then
                     Dim fs As System.IO.FileStream = openDlg.OpenFile()
+                    fs.Close()
                 End If
             End If
         Catch e1 As IOException

@@ -108,17 +108,20 @@ Partial Public Class multall
         Dim htmlhead, htmlend As String
         Dim nowidth, simwidth, dirwidth, genewidth, simpos, dirpos, genepos As Integer
         Dim k2, k5 As Integer
-        Dim note(100) As Integer
+        Dim note(1000) As Integer
         Dim exceptp As Boolean
 
+        ' Files 1 to 3 are closed in the Finally at the end, however the handler ends.
+        Try
         Try
             ' Paths starting with "\" resolve against the root of the current drive. On an
-            ' IOException only a message is shown and the handler carries on.
+            ' IOException a message is shown and the handler stops.
             FileOpen(1, "\blast\test.out", OpenMode.Input)
             FileOpen(2, test, OpenMode.Input)
             FileOpen(3, "\output.html", OpenMode.Output)
         Catch ex As IOException
             MessageBox.Show("file problem", "warning")
+            Exit Sub
         End Try
 
         ' Width 0 turns off line wrapping, so long HTML lines stay whole.
@@ -137,8 +140,7 @@ Partial Public Class multall
         stt = ""
         ' The loop test itself reads a line, so the ">" header of the reference is used up by the
         ' test and stt gets only the lines after it.
-        Do While Not EOF(2) And Not Microsoft.VisualBasic.Left(LineInput(2), 1) = ">"
-            LineInput(2)
+        Do While Not EOF(2) AndAlso Not Microsoft.VisualBasic.Left(LineInput(2), 1) = ">"
         Loop
         ' Lines are joined without separators, so column n of stt is reference position n, the
         ' same indexing as st.
@@ -308,7 +310,7 @@ Partial Public Class multall
 
                     Next
 
-                    end1 = nccendan(psn) + 1
+                    end1 = nccendan(psn)
                     ' st is indexed in query coordinates, so this block's letters go in from
                     ' column qlen(psn) onward.
                     pp = qlen(psn)
@@ -360,6 +362,7 @@ Partial Public Class multall
                                 st(estno) = st(estno) + look_for2 + Mid(look_for1, nccstartap(psn), nccendan(psn) - nccstartap(psn) + 1)
 
                             ElseIf ago(psn - 1) < qlen(psn) And Len(st(estno)) > qlen(psn) Then
+                                st(estno) = st(estno).PadRight(ago(psn), "-"c)
 
                                 For k4 = nccstartap(psn) To end1
                                     If Mid(st(estno), pp, 1) = "-" Then
@@ -410,6 +413,7 @@ Partial Public Class multall
                                     st(estno) = st(estno) + look_for2 + Mid(look_for1, nccstartap(psn), nccendan(psn) - nccstartap(psn) + 1)
 
                                 ElseIf ago(psn - 1) < qlen(psn) And Len(st(estno)) > qlen(psn) Then
+                                    st(estno) = st(estno).PadRight(ago(psn), "-"c)
 
                                     For k4 = nccstartap(psn) To end1
                                         If Mid(st(estno), pp, 1) = "-" Then
@@ -418,6 +422,7 @@ Partial Public Class multall
                                         pp = pp + 1
                                     Next
                                 ElseIf qlen(psn) > qlen(psn - 1) And ago(psn) > ago(psn - 1) And Len(st(estno)) > ago(psn - 1) Then
+                                    st(estno) = st(estno).PadRight(ago(psn), "-"c)
                                     For k4 = nccstartap(psn) To end1
                                         If Mid(st(estno), pp, 1) = "-" Then
                                             Mid(st(estno), pp, 1) = Mid(look_for1, k4, 1)
@@ -435,16 +440,16 @@ Partial Public Class multall
                                 ElseIf qlen(psn) < qlen(psn - 1) And ago(psn) > qlen(psn - 1) Then
                                     For x = qlen(psn) To qlen(psn - 1) - 1
                                         If Mid(st(estno), x, 1) = "-" Then
-                                            Mid(st(estno), x, 1) = Mid(look_for1, pp, 1)
+                                            Mid(st(estno), x, 1) = Mid(look_for1, nccstartap(psn) + x - qlen(psn), 1)
                                             pp = pp + 1
                                         End If
                                     Next
                                 ElseIf qlen(psn) < ago(psn - 1) And ago(psn) > ago(psn - 1) Then
-                                    st(estno) = st(estno) + Mid(look_for1, ago(psn - 1) + 1, ago(psn) - ago(psn - 1) + 1)
+                                    st(estno) = st(estno) + Mid(look_for1, nccstartap(psn) + ago(psn - 1) + 1 - qlen(psn), ago(psn) - ago(psn - 1))
                                     ncc(estno) = ncc(estno) + nccmin(psn) * naswer(psn)
                                     totlen(estno) = totlen(estno) + naswer(psn)
                                 End If
-                                ' note holds 101 entries, and excepno rises at most once per hit.
+                                ' note holds an entry for each hit, and excepno rises at most once per hit.
                                 excep_str(excepno) = st(estno)
 
                                 note(excepno) = estno
@@ -755,10 +760,12 @@ Partial Public Class multall
 
         PrintLine(3, htmlend)
 
+        Finally
         FileClose(1)
         FileClose(2)
         FileClose(3)
         groups.Enabled = True
+        End Try
     End Sub
 
     Private Sub ClearB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearB.Click
@@ -769,10 +776,12 @@ Partial Public Class multall
     Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.TextChanged
         Try
             ' Runs on every edit. Clearing the box or typing "-" alone raises FormatException, so
-            ' the message shows and min keeps its old value. A number outside the Integer range
-            ' throws OverflowException on the assignment, which is not caught here.
+            ' the message shows and min keeps its old value. So does a number outside the Integer
+            ' range, which throws OverflowException on the assignment.
             min = Convert.ToInt64(TextBox2.Text)
         Catch ex As FormatException
+            MessageBox.Show("Error, you should enter an integer!!!")
+        Catch ex As OverflowException
             MessageBox.Show("Error, you should enter an integer!!!")
         End Try
 
@@ -852,6 +861,7 @@ Partial Public Class multall
             FileOpen(3, "\output.html", OpenMode.Append)
         Catch ex4 As Exception
             MessageBox.Show("The multiple alignment file is  bieng processde, please retry again", "warning")
+            Exit Sub
         End Try
 
         htmlhead = "<HTML><HEAD><TITLE>TWIN GENE PROJECT</TITLE></HEAD><BODY>"
@@ -899,6 +909,8 @@ Partial Public Class multall
             similarity_limit = Convert.ToInt64(sim_l.Text)
         Catch ex As FormatException
             MessageBox.Show("Error, you should enter an integer!!!")
+        Catch ex As OverflowException
+            MessageBox.Show("Error, you should enter an integer!!!")
         End Try
     End Sub
 
@@ -907,6 +919,8 @@ Partial Public Class multall
             ' Same input rules as TextBox2.
             minimum_percent = Convert.ToInt64(min_p.Text)
         Catch ex As FormatException
+            MessageBox.Show("Error, you should enter an integer!!!")
+        Catch ex As OverflowException
             MessageBox.Show("Error, you should enter an integer!!!")
         End Try
     End Sub
@@ -929,10 +943,10 @@ Partial Public Class multall
 
                 If Not EOF(1) Then thetext = LineInput(1)
             Loop
-            FileClose(1)
-
         Catch ex As IOException
             MessageBox.Show("Error, file not found!!!")
+        Finally
+            FileClose(1)
         End Try
 
         TextBox1.Text = CStr(list.Items.Count)
@@ -949,7 +963,7 @@ Partial Public Class multall
             dialog.ShowReadOnly = True
             If dialog.ShowDialog() = DialogResult.OK Then
                 If dialog.ReadOnlyChecked = testread Then
-                    dialog.OpenFile()
+                    dialog.OpenFile().Close()
                 End If
             End If
         Catch ex As IOException
@@ -1015,7 +1029,7 @@ Partial Public Class multall
         Dim nccstartap(100) As Integer
         Dim htmlhead, htmlend As String
         Dim k2, k5 As Integer
-        Dim note(100) As Integer
+        Dim note(1000) As Integer
         Dim exceptp As Boolean
 
         ' This handler rebuilds the shared st, stt and estno but not totlen, idaverage or st_all.
@@ -1031,6 +1045,8 @@ Partial Public Class multall
             stfinal(x) = ""
         Next
 
+        ' Files 1 to 3 are closed in the Finally at the end, however the handler ends.
+        Try
         Try
             FileOpen(1, "\blast\test.out", OpenMode.Input)
             FileOpen(2, test, OpenMode.Input)
@@ -1038,11 +1054,11 @@ Partial Public Class multall
             FileWidth(3, 0)
         Catch ex As Exception
             MessageBox.Show("file problem", "warning")
+            Exit Sub
         End Try
 
         stt = ""
-        Do While Not EOF(2) And Not Microsoft.VisualBasic.Left(LineInput(2), 1) = ">"
-            LineInput(2)
+        Do While Not EOF(2) AndAlso Not Microsoft.VisualBasic.Left(LineInput(2), 1) = ">"
         Loop
 
         Do While Not EOF(2)
@@ -1142,7 +1158,7 @@ Partial Public Class multall
 
                     Next
 
-                    end1 = nccendan(psn) + 1
+                    end1 = nccendan(psn)
                     pp = qlen(psn)
 
                     If psn = 0 Then
@@ -1178,6 +1194,7 @@ Partial Public Class multall
                                 st(estno) = st(estno) + look_for3 + Mid(look_for2, nccstartap(psn), nccendan(psn) - nccstartap(psn) + 1)
 
                             ElseIf ago(psn - 1) < qlen(psn) And Len(st(estno)) > qlen(psn) Then
+                                st(estno) = st(estno).PadRight(ago(psn), "-"c)
 
                                 For k4 = nccstartap(psn) To end1
                                     If Mid(st(estno), pp, 1) = "-" Then
@@ -1217,6 +1234,7 @@ Partial Public Class multall
                                     st(estno) = st(estno) + look_for3 + Mid(look_for2, nccstartap(psn), nccendan(psn) - nccstartap(psn) + 1)
 
                                 ElseIf ago(psn - 1) < qlen(psn) And Len(st(estno)) > qlen(psn) Then
+                                    st(estno) = st(estno).PadRight(ago(psn), "-"c)
 
                                     For k4 = nccstartap(psn) To end1
                                         If Mid(st(estno), pp, 1) = "-" Then
@@ -1225,6 +1243,7 @@ Partial Public Class multall
                                         pp = pp + 1
                                     Next
                                 ElseIf qlen(psn) > qlen(psn - 1) And ago(psn) > ago(psn - 1) And Len(st(estno)) > ago(psn - 1) Then
+                                    st(estno) = st(estno).PadRight(ago(psn), "-"c)
                                     For k4 = nccstartap(psn) To end1
                                         If Mid(st(estno), pp, 1) = "-" Then
                                             Mid(st(estno), pp, 1) = Mid(look_for2, k4, 1)
@@ -1243,13 +1262,13 @@ Partial Public Class multall
                                 ElseIf qlen(psn) < qlen(psn - 1) And ago(psn) > qlen(psn - 1) Then
                                     For x = qlen(psn) To qlen(psn - 1) - 1
                                         If Mid(st(estno), x, 1) = "-" Then
-                                            Mid(st(estno), x, 1) = Mid(look_for2, pp, 1)
+                                            Mid(st(estno), x, 1) = Mid(look_for2, nccstartap(psn) + x - qlen(psn), 1)
                                             pp = pp + 1
                                         End If
                                     Next
 
                                 ElseIf qlen(psn) < ago(psn - 1) And ago(psn) > ago(psn - 1) Then
-                                    st(estno) = st(estno) + Mid(look_for2, ago(psn - 1) + 1, ago(psn) - ago(psn - 1) + 1)
+                                    st(estno) = st(estno) + Mid(look_for2, nccstartap(psn) + ago(psn - 1) + 1 - qlen(psn), ago(psn) - ago(psn - 1))
 
                                 End If
                                 excep_str(excepno) = st(estno)
@@ -1431,9 +1450,11 @@ Partial Public Class multall
 
         PrintLine(3, htmlend)
 
+        Finally
         FileClose(1)
         FileClose(2)
         FileClose(3)
+        End Try
     End Sub
 
     Private Sub pend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pend.Click
@@ -1445,6 +1466,8 @@ Partial Public Class multall
             ' Same input rules as TextBox2.
             imstart = Convert.ToInt64(SSTART.Text)
         Catch ex As FormatException
+            MessageBox.Show("Error, you should enter an integer!!!")
+        Catch ex As OverflowException
             MessageBox.Show("Error, you should enter an integer!!!")
         End Try
     End Sub

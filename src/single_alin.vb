@@ -16,9 +16,9 @@ Public Class single_alin
         Application.Exit()
     End Sub
     Private Sub single1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles single1.Click
-        ' SSbjct is indexed by hit number, so hits after the 150th have no slot. The per-block
-        ' arrays below hold blocks 0 to 40 of one hit.
-        Dim s, s1, s2, s3, s4, SSbjct(150), SQuery As String
+        ' SSbjct is indexed by hit number, with a slot for each listed hit. The per-block arrays
+        ' below hold blocks 0 to 40 of one hit and grow when it has more.
+        Dim s, s1, s2, s3, s4, SSbjct(slist.Items.Count), SQuery As String
         Dim dash, dach As String
         Dim coun, coun1, coun2, h, ar, si As Integer
         Dim nombre As Integer = -1
@@ -36,15 +36,17 @@ Public Class single_alin
         Dim ss, s01, sa, sakh, s6, s9, s34 As String
         Dim s11, s12, s13, s14, s15, s16, s17, s18, s19, s5, s0, s7, s8, s10, s32 As String
 
+        ' Files 1 to 3 are closed in the Finally at the end, however the handler ends.
+        Try
         Try
             FileOpen(2, test, OpenMode.Input)
             ' A path starting with a backslash resolves against the root of the current drive.
             FileOpen(3, "\Single_A.html", OpenMode.Output)
         Catch err As IOException
             MessageBox.Show("Sorry, file not found", "warning")
+            Exit Sub
         End Try
-        While (Not EOF(2)) And (Not Strings.Left(LineInput(2), 1) = ">")
-            LineInput(2)
+        While (Not EOF(2)) AndAlso (Not Strings.Left(LineInput(2), 1) = ">")
         End While
 
         ' The rest of the file is joined with no separators, so 1-based positions in datheader are
@@ -57,6 +59,7 @@ Public Class single_alin
             FileOpen(1, "\blast\test.out", OpenMode.Input)
         Catch err As IOException
             MessageBox.Show("Sorry, file problem found", "Warning")
+            Exit Sub
         End Try
         While Not EOF(1)
             positionsubjectstart = -1
@@ -73,6 +76,8 @@ Public Class single_alin
                 While (Not EOF(1)) And (Not Strings.Left(s, 1) = ">")
                     If Strings.Left(s, 5) = "Query" Then
                         positionsubjectstart = positionsubjectstart + 1
+                        If positionsubjectstart > UBound(query) Then ReDim Preserve query(positionsubjectstart), qresu(positionsubjectstart), grouh(positionsubjectstart), grouh1(positionsubjectstart), _
+                            gaps(positionsubjectstart), grouh2(positionsubjectstart), sub1(positionsubjectstart), regroup(positionsubjectstart), mqstart(positionsubjectstart), qresu1(positionsubjectstart), qres(positionsubjectstart)
                         h = 0
                         s34 = s
                         ' h counts every whitespace character seen so far. In "Query 12 ACGT 15"
@@ -145,7 +150,7 @@ Public Class single_alin
                             End If
                             If h >= 3 And Char.IsWhiteSpace(c) Then mqstart(positionsubjectstart) = si - 1
                         Next
-                        mq = mqstart(positionsubjectstart) + 1
+                        mq = mqstart(positionsubjectstart)
                         ar = qres(positionsubjectstart)
                         ' A subject start below its end marks the orientation of the first block.
                         ' Its fragment is preceded by query start - 1 dashes, so with a query
@@ -183,6 +188,7 @@ Public Class single_alin
                                     Next y
                                     SSbjct(coun) += s2 & Mid(s, regroup(positionsubjectstart), mqstart(positionsubjectstart) - regroup(positionsubjectstart) + 1)
                                 ElseIf qresu1(positionsubjectstart - 1) < qres(positionsubjectstart) And Len(SSbjct(coun)) > qres(positionsubjectstart) Then
+                                    SSbjct(coun) = SSbjct(coun).PadRight(qresu1(positionsubjectstart), "-"c)
                                     'this case add missing letters in the subject 
                                     'same letter always match sbct to be replaces by alignment letter
                                     For b = regroup(positionsubjectstart) To mq
@@ -218,6 +224,7 @@ Public Class single_alin
                                         Next y
                                         SSbjct(coun) += s2 & Mid(s, regroup(positionsubjectstart), mqstart(positionsubjectstart) - regroup(positionsubjectstart) + 1)
                                     ElseIf qresu1(positionsubjectstart - 1) < qres(positionsubjectstart) And Len(SSbjct(coun)) > qres(positionsubjectstart) Then
+                                        SSbjct(coun) = SSbjct(coun).PadRight(qresu1(positionsubjectstart), "-"c)
                                         'this case will add missing letter or all same letters
                                         For b = regroup(positionsubjectstart) To mq
                                             If Mid(SSbjct(coun), ar, 1) = "-" Then
@@ -226,6 +233,7 @@ Public Class single_alin
                                             ar = ar + 1
                                         Next b
                                     ElseIf qres(positionsubjectstart) > qres(positionsubjectstart - 1) And qresu1(positionsubjectstart) > qresu1(positionsubjectstart - 1) And Len(SSbjct(coun)) > qresu1(positionsubjectstart - 1) Then
+                                        SSbjct(coun) = SSbjct(coun).PadRight(qresu1(positionsubjectstart), "-"c)
                                         For b = regroup(positionsubjectstart) To mq
                                             If Mid(SSbjct(coun), ar, 1) = "-" Then
                                                 Mid(SSbjct(coun), ar, 1) = Mid(s, b, 1)
@@ -242,12 +250,12 @@ Public Class single_alin
                                     ElseIf qres(positionsubjectstart) < qres(positionsubjectstart - 1) And qresu1(positionsubjectstart) > qres(positionsubjectstart - 1) Then
                                         For si = qres(positionsubjectstart) To qres(positionsubjectstart - 1) - 1
                                             If Mid(SSbjct(coun), si, 1) = "-" Then
-                                                Mid(SSbjct(coun), si, 1) = Mid(s, ar, 1)
+                                                Mid(SSbjct(coun), si, 1) = Mid(s, regroup(positionsubjectstart) + si - qres(positionsubjectstart), 1)
                                                 ar = ar + 1
                                             End If
                                         Next si
                                     ElseIf qres(positionsubjectstart) < qresu1(positionsubjectstart - 1) And qresu1(positionsubjectstart) > qresu1(positionsubjectstart - 1) Then
-                                        SSbjct(coun) += Mid(s, qresu1(positionsubjectstart - 1) + 1, qresu1(positionsubjectstart) - qresu1(positionsubjectstart - 1) + 1)
+                                        SSbjct(coun) += Mid(s, regroup(positionsubjectstart) + qresu1(positionsubjectstart - 1) + 1 - qres(positionsubjectstart), qresu1(positionsubjectstart) - qresu1(positionsubjectstart - 1))
                                     End If
                                     SQuery = SSbjct(coun)
                                     position(nombre) = coun
@@ -352,9 +360,11 @@ Public Class single_alin
         MessageBox.Show(" end of single lignment ", "Notification of alignment End", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ' File number 1 is also opened by the display handler. Opening a number that is still open
         ' throws, so it must be closed before that handler runs again.
+        Finally
         FileClose(1)
         FileClose(2)
         FileClose(3)
+        End Try
     End Sub
 
     Private Sub sdisplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sdisplay.Click
@@ -374,9 +384,10 @@ Public Class single_alin
                     s = LineInput(1) ' advance in the file
                 End If
             End While
-            FileClose(1)
         Catch err As IOException
             MessageBox.Show("Error, file not found!!!")
+        Finally
+            FileClose(1)
         End Try
 
     End Sub
@@ -390,7 +401,7 @@ Public Class single_alin
             openDlg.ShowReadOnly = True
             If openDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                 If openDlg.ReadOnlyChecked = readonlychecker Then
-                    openDlg.OpenFile()
+                    openDlg.OpenFile().Close()
                 End If
             End If
         Catch err As IOException

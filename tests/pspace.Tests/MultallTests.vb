@@ -47,6 +47,10 @@ Public Class MultallTests
     <Fact>
     Public Sub MsaWritesTheReferenceAndTheHitsAboveTheSimilarityLimitWithTheExceptions()
         Dim m = ListedAndSelected()
+        ' Without the reference MSA stops at its message, and closes the report it had opened.
+        File.Move(m.test, m.test & ".away")
+        Assert.Equal({"file problem"}, Ui.Press(m.MSA))
+        File.Move(m.test & ".away", m.test)
         Ui.Type(m.sim_l, "93")
         Ui.Type(m.TextBox2, "10")
         Assert.Equal({" end of Multiple alignment "}, Ui.Press(m.MSA))
@@ -83,6 +87,9 @@ Public Class MultallTests
     <Fact>
     Public Sub GlobalWritesABlockRowForEachSelectedHit()
         Dim m = ListedAndSelected()
+        File.Move(m.test, m.test & ".away")
+        Assert.Equal({"file problem"}, Ui.Press(m.GDisplayB))
+        File.Move(m.test & ".away", m.test)
         Assert.Equal({" end of Global lignment "}, Ui.Press(m.GDisplayB))
         Dim blocks = Ui.Page("/Global.html").Where(Function(l) l.Contains("#"))
         Assert.Equal({New String("#"c, 120),
@@ -92,6 +99,21 @@ Public Class MultallTests
                       New String("#"c, 20) & Space(10) & New String("#"c, 20)}, blocks)
         ' A mismatched base is a black block: one in est1 and est2, three in est4.
         Assert.Equal(5, Regex.Matches(File.ReadAllText("/Global.html"), """Black""><TT>&#143").Count)
+    End Sub
+
+    <Fact>
+    Public Sub MsaAndGlobalPutOverlappingBlocksAtTheirQueryPositions()
+        Samples.WriteReport("overlaps.out")
+        Dim m = Ui.OpenMultall()
+        Ui.Press(m.Display_l)
+        Ui.Press(m.lselect)
+        Ui.Press(m.MSA)
+        Dim rows = Samples.OverlapRows()
+        Assert.Equal(rows.Select(Function(r, i) (i + 1) & " 100 ---> 100" & (i + 6) & " " & r),
+                     Ui.Page("/output.html").Skip(4).Take(4))
+        Ui.Press(m.GDisplayB)
+        Assert.Equal(rows.Select(Function(r) Regex.Replace(r, "[ACGT]", "#").Replace("-", " ").TrimEnd()),
+                     Ui.Page("/Global.html").Skip(2).Take(4))
     End Sub
 
     <Fact>

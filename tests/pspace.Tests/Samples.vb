@@ -21,11 +21,25 @@ Module Samples
     ''' <summary>
     ''' Puts report.out where the program reads the BLAST report: est1 as above, est2 as above with
     ''' base 95 changed, est4 (bases 61 to 120, three bases changed) and est5, whose bases 1 to 20
-    ''' run forward and 31 to 50 backward. est2 and est4 have a gap in the query.
+    ''' run forward and 31 to 50 backward. est2 and est4 have a gap in the query. overlaps.out holds
+    ''' the hits of OverlapRows.
     ''' </summary>
-    Sub WriteReport()
-        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "report.out"), "/blast/test.out", True)
+    Sub WriteReport(Optional ByVal name As String = "report.out")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name), "/blast/test.out", True)
     End Sub
+
+    ''' <summary>
+    ''' The rows of overlaps.out's hits, whose second block overlaps or comes before the first: est6
+    ''' 31-50 then 1-20, est7 31-50 then 21-40 backward, est8 1-20 then 11-30 backward, est9 1-40,
+    ''' 5-10, then 8-50 backward.
+    ''' </summary>
+    Function OverlapRows() As String()
+        Dim dashes = Function(n As Integer) New String("-"c, n)
+        Return {Reference.Substring(0, 20) & dashes(10) & Reference.Substring(30, 20) & dashes(70),
+                dashes(20) & Reference.Substring(20, 30) & dashes(70),
+                Reference.Substring(0, 30) & dashes(90),
+                Reference.Substring(0, 50) & dashes(70)}
+    End Function
 
     Function NewFolder() As String
         Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "pspace-" & Guid.NewGuid().ToString("N"))
