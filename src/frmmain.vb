@@ -32,7 +32,7 @@ Partial Public Class frmmain
         SaveF = ""
 
         ' An empty file makes LineInput throw EndOfStreamException, an IOException, so it also
-        ' reports file not found once its file is closed.
+        ' reports file not found.
         Try
             FileOpen(1, test_f, OpenMode.Input)
             tempLine = LineInput(1)
@@ -45,11 +45,11 @@ Partial Public Class frmmain
                 tempLine = LineInput(1)
                 SaveF &= tempLine
             End While
-            FileClose(1)
             Query.Text = SaveF
         Catch e1 As IOException
-            FileClose(1)
             MessageBox.Show("Error, file not found!!!")
+        Finally
+            FileClose(1)
         End Try
 
     End Sub

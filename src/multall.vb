@@ -441,7 +441,6 @@ Partial Public Class multall
                                     For x = qlen(psn) To qlen(psn - 1) - 1
                                         If Mid(st(estno), x, 1) = "-" Then
                                             Mid(st(estno), x, 1) = Mid(look_for1, nccstartap(psn) + x - qlen(psn), 1)
-                                            pp = pp + 1
                                         End If
                                     Next
                                 ElseIf qlen(psn) < ago(psn - 1) And ago(psn) > ago(psn - 1) Then
@@ -1263,7 +1262,6 @@ Partial Public Class multall
                                     For x = qlen(psn) To qlen(psn - 1) - 1
                                         If Mid(st(estno), x, 1) = "-" Then
                                             Mid(st(estno), x, 1) = Mid(look_for2, nccstartap(psn) + x - qlen(psn), 1)
-                                            pp = pp + 1
                                         End If
                                     Next
 

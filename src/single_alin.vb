@@ -251,7 +251,6 @@ Public Class single_alin
                                         For si = qres(positionsubjectstart) To qres(positionsubjectstart - 1) - 1
                                             If Mid(SSbjct(coun), si, 1) = "-" Then
                                                 Mid(SSbjct(coun), si, 1) = Mid(s, regroup(positionsubjectstart) + si - qres(positionsubjectstart), 1)
-                                                ar = ar + 1
                                             End If
                                         Next si
                                     ElseIf qres(positionsubjectstart) < qresu1(positionsubjectstart - 1) And qresu1(positionsubjectstart) > qresu1(positionsubjectstart - 1) Then
