@@ -27,7 +27,7 @@ Partial Class frmmain
     Friend WithEvents format As System.Windows.Forms.Button
     Friend WithEvents BlastB As System.Windows.Forms.Button
     Friend WithEvents Query As System.Windows.Forms.TextBox
-    Friend WithEvents MuktAllB As System.Windows.Forms.Button
+    Friend WithEvents MultAllB As System.Windows.Forms.Button
     Friend WithEvents mBrowse As System.Windows.Forms.Button
     Friend WithEvents QFile As System.Windows.Forms.TextBox
     Friend WithEvents Command2 As System.Windows.Forms.Button
@@ -39,7 +39,7 @@ Partial Class frmmain
         Me.Command2 = New System.Windows.Forms.Button
         Me.QFile = New System.Windows.Forms.TextBox
         Me.Query = New System.Windows.Forms.TextBox
-        Me.MuktAllB = New System.Windows.Forms.Button
+        Me.MultAllB = New System.Windows.Forms.Button
         Me.BlastB = New System.Windows.Forms.Button
         Me.EValue = New System.Windows.Forms.TextBox
         Me.EV = New System.Windows.Forms.Label
@@ -89,14 +89,14 @@ Partial Class frmmain
         Me.Query.TabIndex = 3
         Me.Query.Text = ""
         '
-        'MuktAllB
+        'MultAllB
         '
-        Me.MuktAllB.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.MuktAllB.Location = New System.Drawing.Point(344, 400)
-        Me.MuktAllB.Name = "MuktAllB"
-        Me.MuktAllB.Size = New System.Drawing.Size(72, 40)
-        Me.MuktAllB.TabIndex = 4
-        Me.MuktAllB.Text = "Multall"
+        Me.MultAllB.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MultAllB.Location = New System.Drawing.Point(344, 400)
+        Me.MultAllB.Name = "MultAllB"
+        Me.MultAllB.Size = New System.Drawing.Size(72, 40)
+        Me.MultAllB.TabIndex = 4
+        Me.MultAllB.Text = "Multall"
         '
         'BlastB
         '
@@ -202,7 +202,7 @@ Partial Class frmmain
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(720, 454)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.mBrowse, Me.format, Me.Label4, Me.Label1, Me.EValue, Me.EV, Me.PValue, Me.Label2, Me.LocalDB, Me.Label3, Me.BlastB, Me.MuktAllB, Me.Query, Me.QFile, Me.Command2, Me.ImportB})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.mBrowse, Me.format, Me.Label4, Me.Label1, Me.EValue, Me.EV, Me.PValue, Me.Label2, Me.LocalDB, Me.Label3, Me.BlastB, Me.MultAllB, Me.Query, Me.QFile, Me.Command2, Me.ImportB})
         Me.Name = "frmmain"
         Me.Text = "main"
         Me.ResumeLayout(False)

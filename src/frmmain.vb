@@ -54,7 +54,7 @@ Partial Public Class frmmain
 
     End Sub
 
-    Private Sub MuktAllB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MuktAllB.Click
+    Private Sub MultAllB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MultAllB.Click
 
         Form.ActiveForm.Hide()
         fr1.test = QFile.Text

@@ -11,7 +11,7 @@ Partial Class single_alin
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents SBROESE As System.Windows.Forms.Button
+    Friend WithEvents sBrowse As System.Windows.Forms.Button
     Friend WithEvents slist As System.Windows.Forms.CheckedListBox
     Friend WithEvents single1 As System.Windows.Forms.Button
     Friend WithEvents sdisplay As System.Windows.Forms.Button
@@ -29,7 +29,7 @@ Partial Class single_alin
         Me.single1 = New System.Windows.Forms.Button
         Me.finish = New System.Windows.Forms.Button
         Me.sdisplay = New System.Windows.Forms.Button
-        Me.SBROESE = New System.Windows.Forms.Button
+        Me.sBrowse = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'slist
@@ -67,20 +67,20 @@ Partial Class single_alin
         Me.sdisplay.TabIndex = 3
         Me.sdisplay.Text = "display"
         '
-        'SBROESE
+        'sBrowse
         '
-        Me.SBROESE.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.SBROESE.Location = New System.Drawing.Point(96, 328)
-        Me.SBROESE.Name = "SBROESE"
-        Me.SBROESE.Size = New System.Drawing.Size(136, 56)
-        Me.SBROESE.TabIndex = 4
-        Me.SBROESE.Text = "Browse files"
+        Me.sBrowse.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.sBrowse.Location = New System.Drawing.Point(96, 328)
+        Me.sBrowse.Name = "sBrowse"
+        Me.sBrowse.Size = New System.Drawing.Size(136, 56)
+        Me.sBrowse.TabIndex = 4
+        Me.sBrowse.Text = "Browse files"
         '
         'single_alin
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(520, 430)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.SBROESE, Me.sdisplay, Me.finish, Me.single1, Me.slist})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.sBrowse, Me.sdisplay, Me.finish, Me.single1, Me.slist})
         Me.Name = "single_alin"
         Me.Text = "single_alin"
         Me.ResumeLayout(False)

@@ -391,7 +391,7 @@ Public Class single_alin
 
     End Sub
 
-    Private Sub SBROESE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SBROESE.Click
+    Private Sub sBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sBrowse.Click
         Dim sr As FileStream
         Dim readonlychecker As Boolean = True
         MessageBox.Show("Right click to open the file", "Notification")

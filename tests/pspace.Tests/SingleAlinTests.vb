@@ -96,7 +96,7 @@ Public Class SingleAlinTests
         Assert.Equal({"Right click to open the file", "Open"}, Ui.Press(m.Browse))
         Ui.Press(m.next1)
         Dim s = Ui.Shown(Of single_alin)()
-        Assert.Equal({"Right click to open the file", "Open"}, Ui.Press(s.SBROESE))
+        Assert.Equal({"Right click to open the file", "Open"}, Ui.Press(s.sBrowse))
         Assert.Same(s, Ui.Shown(Of single_alin)())
     End Sub
 

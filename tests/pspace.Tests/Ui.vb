@@ -35,7 +35,7 @@ Module Ui
     Function OpenMultall() As multall
         Dim main = Login()
         main.QFile.Text = Samples.WriteReference(Samples.NewFolder())
-        Press(main.MuktAllB)
+        Press(main.MultAllB)
         Return Shown(Of multall)()
     End Function
 
