@@ -52,9 +52,9 @@ Partial Public Class multall
         Dim ibase As String
         Dim end1 As Integer
         Dim k4 As Integer
-        Dim coloure, hex1, fontline, trashm, textb, hex2, hex3, hex4, colours, cah, gbase As String
-        Dim mseqa(1000) As String
-        Dim cbh As String
+        Dim letter, cell_a, fontline, table_tag, textb, cell_c, cell_t, cell_g, letter_cell, cell_space, ref_cells As String
+        Dim row_cells(1000) As String
+        Dim line_break As String
         ' Block arrays hold blocks 0 to 100 of one hit; psn past 100 overflows them.
         Dim ndiff(100) As Integer
         Dim gt(1000) As String
@@ -79,7 +79,7 @@ Partial Public Class multall
         Dim look_for2 As String
         Dim i As Integer
         Dim kc As Integer
-        Dim headertrash As String
+        Dim heading As String
         Dim alignment_etw As String
         Dim nocss As Boolean
         Dim exceptg As Boolean
@@ -617,8 +617,8 @@ Partial Public Class multall
         fontline = "<BASEFONT NAME=" + Chr(34) + "Courier" + Chr(34) + ">"
         PrintLine(3, fontline)
 
-        trashm = "<TABLE WIDTH=" + Chr(34) + "2000" + Chr(34) + ">"
-        PrintLine(3, trashm)
+        table_tag = "<TABLE WIDTH=" + Chr(34) + "2000" + Chr(34) + ">"
+        PrintLine(3, table_tag)
 
         gnumbers = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<TT>" + gnumbers + "<TT>"
         PrintLine(3, gnumbers)
@@ -656,37 +656,37 @@ Partial Public Class multall
         Next
         Mid(finalstt, genepos, genewidth) = "gene" + pad
 
-        hex1 = "<FONT COLOR=" + Chr(34) + "Blue" + Chr(34) + ">" + "<TT>A<TT>"
-        hex2 = "<FONT COLOR=" + Chr(34) + "Red" + Chr(34) + ">" + "<TT>C<TT>"
-        hex3 = "<FONT COLOR=" + Chr(34) + "Orange" + Chr(34) + ">" + "<TT>T<TT>"
-        hex4 = "<FONT COLOR=" + Chr(34) + "Green" + Chr(34) + ">" + "<TT>G<TT>"
-        cah = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<TT>&nbsp<TT>"
-        cbh = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<BR>"
+        cell_a = "<FONT COLOR=" + Chr(34) + "Blue" + Chr(34) + ">" + "<TT>A<TT>"
+        cell_c = "<FONT COLOR=" + Chr(34) + "Red" + Chr(34) + ">" + "<TT>C<TT>"
+        cell_t = "<FONT COLOR=" + Chr(34) + "Orange" + Chr(34) + ">" + "<TT>T<TT>"
+        cell_g = "<FONT COLOR=" + Chr(34) + "Green" + Chr(34) + ">" + "<TT>G<TT>"
+        cell_space = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<TT>&nbsp<TT>"
+        line_break = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<BR>"
 
-        PrintLine(3, cbh)
+        PrintLine(3, line_break)
         PrintLine(3, gdisplay)
-        PrintLine(3, cbh)
+        PrintLine(3, line_break)
 
         For psn = 1 To Len(finalstt)
             If Mid(finalstt, psn, 1) = "A" Then
-                gbase = gbase + hex1
+                ref_cells = ref_cells + cell_a
             ElseIf Mid(finalstt, psn, 1) = "C" Then
-                gbase = gbase + hex2
+                ref_cells = ref_cells + cell_c
             ElseIf Mid(finalstt, psn, 1) = "T" Then
-                gbase = gbase + hex3
+                ref_cells = ref_cells + cell_t
             ElseIf Mid(finalstt, psn, 1) = "G" Then
-                gbase = gbase + hex4
+                ref_cells = ref_cells + cell_g
             ElseIf Mid(finalstt, psn, 1) = " " Then
-                gbase = gbase + cah
+                ref_cells = ref_cells + cell_space
             Else
-                coloure = Mid(finalstt, psn, 1)
-                colours = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + coloure
-                gbase = gbase + colours
+                letter = Mid(finalstt, psn, 1)
+                letter_cell = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + letter
+                ref_cells = ref_cells + letter_cell
             End If
         Next
-        PrintLine(3, gbase) 'this is the sbjct sequnece
-        PrintLine(3, cbh)
-        colours = ""
+        PrintLine(3, ref_cells) 'this is the sbjct sequnece
+        PrintLine(3, line_break)
+        letter_cell = ""
 
         alignment_etw = CStr(estno)
 
@@ -703,28 +703,28 @@ Partial Public Class multall
                         ' upper-cased, so the reference must be upper-case for any base to be
                         ' coloured.
                         If Mid(stfinal(x), psn, 1) = Mid(finalstt, psn, 1) And Mid(stfinal(x), psn, 1) = "A" Then
-                            mseqa(x) = mseqa(x) + hex1
+                            row_cells(x) = row_cells(x) + cell_a
                         ElseIf Mid(stfinal(x), psn, 1) = Mid(finalstt, psn, 1) And Mid(stfinal(x), psn, 1) = "C" Then
-                            mseqa(x) = mseqa(x) + hex2
+                            row_cells(x) = row_cells(x) + cell_c
                         ElseIf Mid(stfinal(x), psn, 1) = Mid(finalstt, psn, 1) And Mid(stfinal(x), psn, 1) = "T" Then
-                            mseqa(x) = mseqa(x) + hex3
+                            row_cells(x) = row_cells(x) + cell_t
                         ElseIf Mid(stfinal(x), psn, 1) = Mid(finalstt, psn, 1) And Mid(stfinal(x), psn, 1) = "G" Then
-                            mseqa(x) = mseqa(x) + hex4
+                            row_cells(x) = row_cells(x) + cell_g
                         ElseIf Mid(stfinal(x), psn, 1) = " " Then
-                            mseqa(x) = mseqa(x) + cah
+                            row_cells(x) = row_cells(x) + cell_space
                         Else
-                            coloure = Mid(stfinal(x), psn, 1)
-                            colours = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + coloure
-                            mseqa(x) = mseqa(x) + colours
+                            letter = Mid(stfinal(x), psn, 1)
+                            letter_cell = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + letter
+                            row_cells(x) = row_cells(x) + letter_cell
                         End If
                     Next
 
                     ' Rows at or below the similarity limit are built but not printed.
                     If idaverage(x) > similarity_limit Then
-                        PrintLine(3, mseqa(x))
-                        PrintLine(3, cbh)
+                        PrintLine(3, row_cells(x))
+                        PrintLine(3, line_break)
                     End If
-                    colours = ""
+                    letter_cell = ""
                 End If
 
             Next
@@ -734,22 +734,22 @@ Partial Public Class multall
 
         textb = "<TEXT=" + Chr(34) + "Black" + Chr(34) + ">"
         PrintLine(3, textb)
-        headertrash = headertrash + vbCrLf
-        headertrash = headertrash + "**************************** EXCEPTIONS*************************************"
+        heading = heading + vbCrLf
+        heading = heading + "**************************** EXCEPTIONS*************************************"
 
-        PrintLine(3, cbh)
-        PrintLine(3, headertrash)
+        PrintLine(3, line_break)
+        PrintLine(3, heading)
 
         If excepno >= 0 Then
             For k1 = 0 To excepno
                 ' note holds 0-based hit numbers, shown here 1-based.
                 unex = "exception ocurred at est  " + CStr(note(k1) + 1) + " which has standard number of " + st_all(note(k1))
-                PrintLine(3, cbh)
+                PrintLine(3, line_break)
                 PrintLine(3, unex)
             Next
         End If
 
-        PrintLine(3, cbh)
+        PrintLine(3, line_break)
 
         For x = 1 To 10000
 
@@ -789,13 +789,13 @@ Partial Public Class multall
     Private Sub groups_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles groups.Click
         no = estno
         Dim tot As Integer
-        Dim trashm1 As String
+        Dim line_break As String
         ' gdiff(i, j - 1) holds the base of hit i at column j where it differs from stt and is not
         ' "-", otherwise a space. MSA must run first, because st, stt, estno, totlen and idaverage
         ' come from it.
         Dim gdiff(no, Len(stt)) As String
         Dim i, j, kout As Integer
-        Dim deccombl, headertrash As String
+        Dim deccombl, heading As String
         Dim grs(no) As group
         Dim htmlhead, htmlend As String
         Dim k As Integer
@@ -850,7 +850,7 @@ Partial Public Class multall
             Next
         Next
 
-        trashm1 = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<BR>"
+        line_break = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<BR>"
         For i = 1 To 100000
 
         Next
@@ -867,12 +867,12 @@ Partial Public Class multall
 
         PrintLine(3, htmlhead)
 
-        PrintLine(3, trashm1)
-        headertrash = headertrash + vbCrLf
-        headertrash = headertrash + "*******************************GROUPS***************************************"
+        PrintLine(3, line_break)
+        heading = heading + vbCrLf
+        heading = heading + "*******************************GROUPS***************************************"
 
-        PrintLine(3, headertrash)
-        PrintLine(3, trashm1)
+        PrintLine(3, heading)
+        PrintLine(3, line_break)
 
         Try
             For i = 0 To list.Items.Count - 1
@@ -884,7 +884,7 @@ Partial Public Class multall
                     End If
                     deccombl = " The group of EST " + CStr(i + 1) + " is " + CStr(grs(i).psv)
                     PrintLine(3, deccombl)
-                    PrintLine(3, trashm1)
+                    PrintLine(3, line_break)
                 End If
             Next
 
@@ -988,9 +988,9 @@ Partial Public Class multall
         Dim strucp As Boolean
         Dim end1 As Integer
         Dim k4 As Integer
-        Dim coloure, hex1, fontline, trashm, textb, hex2, chh, hex3, hex4, colours, cah, gbase As String
-        Dim mseqe(1000) As String
-        Dim cbh As String
+        Dim letter, cell_a, fontline, table_tag, textb, cell_c, cell_mismatch, cell_t, cell_g, letter_cell, cell_space, ref_cells As String
+        Dim row_cells(1000) As String
+        Dim line_break As String
         Dim ndiff(100) As Integer
         Dim gt(1000) As String
         Dim blast(100) As String
@@ -1010,7 +1010,7 @@ Partial Public Class multall
         Dim look_for2, look_for3 As String
         Dim i As Integer
         Dim kc As Integer
-        Dim headertrash As String
+        Dim heading As String
         Dim alignment1 As String
         Dim nocss, exceptg As Boolean
         Dim tline As String
@@ -1349,13 +1349,13 @@ Partial Public Class multall
         finalstt = stt
 
         '*************************************
-        hex1 = "<FONT COLOR=" + Chr(34) + "Blue" + Chr(34) + ">" + "<TT>&#143<TT>" 'A
-        hex2 = "<FONT COLOR=" + Chr(34) + "Red" + Chr(34) + ">" + "<TT>&#143<TT>" 'C
-        hex3 = "<FONT COLOR=" + Chr(34) + "Orange" + Chr(34) + ">" + "<TT>&#143<TT>" 'T
-        hex4 = "<FONT COLOR=" + Chr(34) + "Green" + Chr(34) + ">" + "<TT>&#143<TT>" 'G
-        cah = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<TT>&nbsp<TT>"
-        cbh = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<BR>"
-        chh = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<TT>&#143<TT>"
+        cell_a = "<FONT COLOR=" + Chr(34) + "Blue" + Chr(34) + ">" + "<TT>&#143<TT>" 'A
+        cell_c = "<FONT COLOR=" + Chr(34) + "Red" + Chr(34) + ">" + "<TT>&#143<TT>" 'C
+        cell_t = "<FONT COLOR=" + Chr(34) + "Orange" + Chr(34) + ">" + "<TT>&#143<TT>" 'T
+        cell_g = "<FONT COLOR=" + Chr(34) + "Green" + Chr(34) + ">" + "<TT>&#143<TT>" 'G
+        cell_space = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<TT>&nbsp<TT>"
+        line_break = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<BR>"
+        cell_mismatch = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + "<TT>&#143<TT>"
 
         htmlhead = "<HTML><HEAD><TITLE>TWIN GENE PROJECT</TITLE></HEAD><BODY>"
 
@@ -1364,30 +1364,30 @@ Partial Public Class multall
         fontline = "<BASEFONT NAME=" + Chr(34) + "Courier" + Chr(34) + ">"
         PrintLine(3, fontline)
 
-        trashm = "<TABLE WIDTH=" + Chr(34) + "2000" + Chr(34) + ">"
-        PrintLine(3, trashm)
+        table_tag = "<TABLE WIDTH=" + Chr(34) + "2000" + Chr(34) + ">"
+        PrintLine(3, table_tag)
 
         For psn = 1 To Len(finalstt)
             If Mid(finalstt, psn, 1) = "A" Then
-                gbase = gbase + hex1
+                ref_cells = ref_cells + cell_a
             ElseIf Mid(finalstt, psn, 1) = "C" Then
-                gbase = gbase + hex2
+                ref_cells = ref_cells + cell_c
             ElseIf Mid(finalstt, psn, 1) = "T" Then
-                gbase = gbase + hex3
+                ref_cells = ref_cells + cell_t
             ElseIf Mid(finalstt, psn, 1) = "G" Then
-                gbase = gbase + hex4
+                ref_cells = ref_cells + cell_g
             ElseIf Mid(finalstt, psn, 1) = " " Then
-                gbase = gbase + cah
+                ref_cells = ref_cells + cell_space
             Else
-                coloure = Mid(finalstt, psn, 1)
-                colours = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + coloure
-                gbase = gbase + colours
+                letter = Mid(finalstt, psn, 1)
+                letter_cell = "<FONT COLOR=" + Chr(34) + "Black" + Chr(34) + ">" + letter
+                ref_cells = ref_cells + letter_cell
             End If
         Next
-        PrintLine(3, gbase) 'this is the sbjct sequnece
+        PrintLine(3, ref_cells) 'this is the sbjct sequnece
         '*************************************
-        PrintLine(3, cbh)
-        colours = ""
+        PrintLine(3, line_break)
+        letter_cell = ""
 
         alignment1 = CStr(estno)
 
@@ -1398,25 +1398,25 @@ Partial Public Class multall
                     For psn = 1 To Len(stfinal(x))
 
                         If Mid(stfinal(x), psn, 1) = Mid(finalstt, psn, 1) And Mid(stfinal(x), psn, 1) = "A" Then
-                            mseqe(x) = mseqe(x) + hex1
+                            row_cells(x) = row_cells(x) + cell_a
                         ElseIf Mid(stfinal(x), psn, 1) = Mid(finalstt, psn, 1) And Mid(stfinal(x), psn, 1) = "C" Then
-                            mseqe(x) = mseqe(x) + hex2
+                            row_cells(x) = row_cells(x) + cell_c
                         ElseIf Mid(stfinal(x), psn, 1) = Mid(finalstt, psn, 1) And Mid(stfinal(x), psn, 1) = "T" Then
-                            mseqe(x) = mseqe(x) + hex3
+                            row_cells(x) = row_cells(x) + cell_t
                         ElseIf Mid(stfinal(x), psn, 1) = Mid(finalstt, psn, 1) And Mid(stfinal(x), psn, 1) = "G" Then
-                            mseqe(x) = mseqe(x) + hex4
+                            row_cells(x) = row_cells(x) + cell_g
                         ElseIf Mid(stfinal(x), psn, 1) = " " Then
-                            mseqe(x) = mseqe(x) + cah
+                            row_cells(x) = row_cells(x) + cell_space
                         ElseIf Mid(stfinal(x), psn, 1) <> Mid(finalstt, psn, 1) And Mid(stfinal(x), psn, 1) = "-" Then
-                            mseqe(x) = mseqe(x) + cah
+                            row_cells(x) = row_cells(x) + cell_space
                         Else
-                            mseqe(x) = mseqe(x) + chh
+                            row_cells(x) = row_cells(x) + cell_mismatch
                         End If
 
                     Next
-                    PrintLine(3, mseqe(x))
-                    PrintLine(3, cbh)
-                    colours = ""
+                    PrintLine(3, row_cells(x))
+                    PrintLine(3, line_break)
+                    letter_cell = ""
                 End If
             Next
         Catch ex2 As Exception
@@ -1425,21 +1425,21 @@ Partial Public Class multall
 
         textb = "<TEXT=" + Chr(34) + "Black" + Chr(34) + ">"
         PrintLine(3, textb)
-        headertrash = headertrash + vbCrLf
-        headertrash = headertrash + "**************************** EXCEPTIONS*************************************"
-        PrintLine(3, cbh)
-        PrintLine(3, headertrash)
+        heading = heading + vbCrLf
+        heading = heading + "**************************** EXCEPTIONS*************************************"
+        PrintLine(3, line_break)
+        PrintLine(3, heading)
 
         If excepno >= 0 Then
             ' st_all is not filled in this handler, so only the hit number is listed.
             For k1 = 0 To excepno
                 unex = "exception ocurred at est  " + CStr(note(k1) + 1)
-                PrintLine(3, cbh)
+                PrintLine(3, line_break)
                 PrintLine(3, unex)
             Next
         End If
 
-        PrintLine(3, cbh)
+        PrintLine(3, line_break)
         For x = 1 To 10000
 
         Next
