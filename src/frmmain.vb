@@ -27,7 +27,6 @@ Partial Public Class frmmain
     Private Sub ImportB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportB.Click
 
         Dim tempLine, SaveF As String
-        Dim cnt As Integer = 0
         test_f = QFile.Text
         SaveF = ""
 
@@ -41,7 +40,6 @@ Partial Public Class frmmain
             ' with no separator so the sequence shows as one unbroken string.
             SaveF &= tempLine & vbCrLf
             While Not EOF(1)
-                cnt += 1
                 tempLine = LineInput(1)
                 SaveF &= tempLine
             End While
@@ -98,7 +96,6 @@ Partial Public Class frmmain
     End Sub
 
     Private Sub mBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mBrowse.Click
-        Dim rhs As Boolean = True
         MessageBox.Show("Right click to open the file", "Notification")
 
         'Start a Try block
@@ -108,7 +105,7 @@ Partial Public Class frmmain
             Dim openDlg As New OpenFileDialog()
             openDlg.ShowReadOnly = True
             If openDlg.ShowDialog() = DialogResult.OK Then
-                If openDlg.ReadOnlyChecked = rhs Then
+                If openDlg.ReadOnlyChecked Then
                     Dim fs As System.IO.FileStream = openDlg.OpenFile()
                     fs.Close()
                 End If

@@ -17,17 +17,14 @@ Partial Public Class multall
     ''' Sized for hits 0 to 1000; more hits than that overflow these arrays.
     ''' </summary>
     Dim idaverage(1000) As Integer
-    Dim edch(1000) As Integer, stch(1000) As Integer
     Public min As Integer
     Dim excepn As Integer
     Dim estno As Integer
     Dim no As Integer
-    Dim d As Integer
     Dim imstart As Integer
     Dim similarity_limit As Integer
     Dim minimum_percent As Integer
     Dim totlen(1000) As Integer
-    Dim excep_str(1000) As String
     Dim st(1000) As String, stfinal(1000) As String
     Dim stt As String
     Dim gmsg As String
@@ -41,14 +38,12 @@ Partial Public Class multall
     End Structure
 
     Private Sub MSA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MSA.Click
-        Dim yes As Boolean = True
         ' groups reads st, totlen and idaverage set here and appends to the page this handler
         ' holds open, so it stays disabled until the file is closed below.
         groups.Enabled = False
         Dim exceptc, ncss, nco As Boolean
         Dim nccstartf As Boolean = True
         Dim base As String
-        Dim strucp As Boolean
         Dim ibase As String
         Dim end1 As Integer
         Dim k4 As Integer
@@ -72,7 +67,6 @@ Partial Public Class multall
         Dim mseq(100) As String
         Dim mstr(1000) As String
         Dim tempresult As Boolean = True
-        Dim similar As Boolean = True
         Dim psn As Integer = -1
         Dim pp As Integer
         Dim look_for1 As String
@@ -80,16 +74,13 @@ Partial Public Class multall
         Dim i As Integer
         Dim kc As Integer
         Dim heading As String
-        Dim alignment_etw As String
-        Dim nocss As Boolean
         Dim exceptg As Boolean
         Dim tline As String
         Dim dtest As Boolean
         Dim formerest As Boolean = True
-        Dim strucd, smaller, greater As Boolean
+        Dim smaller, greater As Boolean
         Dim numstr, gdisplay, gnumbers, obase As String
         Dim st_all(1000) As String
-        Dim bb_start As Boolean
         Dim estn(1000) As Integer
         Dim rad(1000) As String
         Dim nccmin(100) As Integer
@@ -127,12 +118,9 @@ Partial Public Class multall
         ' Width 0 turns off line wrapping, so long HTML lines stay whole.
         FileWidth(3, 0)
 
-        alignment_etw = CStr(0)
         estno = 0
         For x = 0 To idaverage.GetUpperBound(0)
             idaverage(x) = 0
-            edch(x) = 0
-            stch(x) = 0
             st(x) = ""
             stfinal(x) = ""
             totlen(x) = 0
@@ -173,8 +161,6 @@ Partial Public Class multall
             tempresult = False
             psn = -1
             look_for1 = LineInput(1)
-            strucp = False
-            similar = True
             Do While Not EOF(1) And Not Microsoft.VisualBasic.Left(look_for1, 1) = ">"
 
                 tempresult = True
@@ -220,7 +206,6 @@ Partial Public Class multall
 
                     Next
 
-                    strucd = True
 
                 End If
 
@@ -391,7 +376,7 @@ Partial Public Class multall
                             ' excepn is an Integer, and Not 0 is -1 while Not -1 is 0. This test
                             ' therefore holds only while excepn is 0, so each hit opens at most
                             ' one exception, and only for a block longer than min.
-                            If tempresult = yes And Len(Mid(look_for1, nccstartap(psn), nccendan(psn) - nccstartap(psn) + 1)) > min And Not excepn Then
+                            If tempresult And Len(Mid(look_for1, nccstartap(psn), nccendan(psn) - nccstartap(psn) + 1)) > min And Not excepn Then
                                 excepno = excepno + 1
                                 excepn = -1
                             Else
@@ -449,7 +434,6 @@ Partial Public Class multall
                                     totlen(estno) = totlen(estno) + naswer(psn)
                                 End If
                                 ' note holds an entry for each hit, and excepno rises at most once per hit.
-                                excep_str(excepno) = st(estno)
 
                                 note(excepno) = estno
 
@@ -472,10 +456,7 @@ Partial Public Class multall
                 nco = True
                 nccstartf = True
                 ncss = False
-                strucd = False
-                bb_start = False
                 stcountn = 0
-                bb_start = False
                 dtest = False
 
             Loop
@@ -511,7 +492,6 @@ Partial Public Class multall
                 qq(i) = ""
                 nccmax(i) = ""
             Next
-            nocss = False
             excepn = 0
             exceptc = False
             exceptg = False
@@ -520,7 +500,6 @@ Partial Public Class multall
             nco = False
             nccstartf = True
             ncss = False
-            strucd = False
 
             pp = 0
             end1 = 0
@@ -568,7 +547,6 @@ Partial Public Class multall
         'formating the alignmenet to be displayed
         For x = 0 To estno
             st(x) = st(x).ToUpper
-            edch(x) = Len(st(x))
             For pp = 1 To Len(stt) - Len(st(x))
                 tempstr(x) = tempstr(x) + "-"
             Next
@@ -688,7 +666,6 @@ Partial Public Class multall
         PrintLine(3, line_break)
         letter_cell = ""
 
-        alignment_etw = CStr(estno)
 
         Try
 
@@ -954,14 +931,13 @@ Partial Public Class multall
 
     Private Sub Browse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Browse.Click
 
-        Dim testread As Boolean = True, stream As FileStream
         MessageBox.Show("Right click to open the file", "Notification")
 
         Try
             Dim dialog As New OpenFileDialog()
             dialog.ShowReadOnly = True
             If dialog.ShowDialog() = DialogResult.OK Then
-                If dialog.ReadOnlyChecked = testread Then
+                If dialog.ReadOnlyChecked Then
                     dialog.OpenFile().Close()
                 End If
             End If
@@ -980,12 +956,10 @@ Partial Public Class multall
     End Sub
 
     Private Sub GDisplayB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GDisplayB.Click
-        Dim yes As Boolean = True
         Dim exceptc, ncss As Boolean
         Dim nco As Boolean = True
         Dim nccstartf As Boolean = True
         Dim base As String
-        Dim strucp As Boolean
         Dim end1 As Integer
         Dim k4 As Integer
         Dim letter, cell_a, fontline, table_tag, textb, cell_c, cell_mismatch, cell_t, cell_g, letter_cell, cell_space, ref_cells As String
@@ -1002,22 +976,18 @@ Partial Public Class multall
         Dim excepno As Integer = -1
         Dim unex As String
         Dim x As Integer
-        Dim idaver(1000) As Integer
         Dim tempresult As Boolean = True
-        Dim similar As Boolean = True
         Dim psn As Integer = -1
         Dim pp As Integer
         Dim look_for2, look_for3 As String
         Dim i As Integer
         Dim kc As Integer
         Dim heading As String
-        Dim alignment1 As String
-        Dim nocss, exceptg As Boolean
+        Dim exceptg As Boolean
         Dim tline As String
         Dim dtest As Boolean
         Dim formerest As Boolean = True
-        Dim strucd, smaller, greater As Boolean
-        Dim bb_start As Boolean
+        Dim smaller, greater As Boolean
         Dim tempstr(1000) As String
         Dim stcountn As Integer
         Dim qq(100) As String
@@ -1035,11 +1005,7 @@ Partial Public Class multall
         ' A groups run after it therefore mixes this alignment with the similarity values of the
         ' last MSA run, and st is not upper-cased here.
         estno = 0
-        alignment1 = CStr(0)
-        For x = 0 To idaver.GetUpperBound(0)
-            idaver(x) = 0
-            edch(x) = 0
-            stch(x) = 0
+        For x = 0 To st.GetUpperBound(0)
             st(x) = ""
             stfinal(x) = ""
         Next
@@ -1074,8 +1040,6 @@ Partial Public Class multall
             tempresult = False
             psn = -1
             look_for2 = LineInput(1)
-            strucp = False
-            similar = True
             Do While Not EOF(1) And Not Microsoft.VisualBasic.Left(look_for2, 1) = ">"
 
                 tempresult = True
@@ -1216,7 +1180,7 @@ Partial Public Class multall
                         Else
 
                             ' Same exception rule as MSA: the test holds only while excepn is 0.
-                            If tempresult = yes And Len(Mid(look_for2, nccstartap(psn), nccendan(psn) - nccstartap(psn) + 1)) > min And Not excepn Then
+                            If tempresult And Len(Mid(look_for2, nccstartap(psn), nccendan(psn) - nccstartap(psn) + 1)) > min And Not excepn Then
                                 excepno = excepno + 1
                                 excepn = -1
                             Else
@@ -1269,7 +1233,6 @@ Partial Public Class multall
                                     st(estno) = st(estno) + Mid(look_for2, nccstartap(psn) + ago(psn - 1) + 1 - qlen(psn), ago(psn) - ago(psn - 1))
 
                                 End If
-                                excep_str(excepno) = st(estno)
 
                                 note(excepno) = estno
 
@@ -1291,10 +1254,7 @@ Partial Public Class multall
                 nco = True
                 nccstartf = True
                 ncss = False
-                strucd = False
-                bb_start = False
                 stcountn = 0
-                bb_start = False
                 dtest = False
 
             Loop
@@ -1314,7 +1274,6 @@ Partial Public Class multall
                 qq(i) = ""
             Next
 
-            nocss = False
             excepn = 0
             exceptc = False
             exceptg = False
@@ -1323,7 +1282,6 @@ Partial Public Class multall
             nco = True
             nccstartf = True
             ncss = False
-            strucd = False
             pp = 0
             end1 = 0
             k4 = 0
@@ -1338,7 +1296,6 @@ Partial Public Class multall
 
         ' stfinal carries no label columns here, so column psn compares directly with stt.
         For x = 0 To estno
-            edch(x) = Len(st(x))
             For pp = 1 To Len(stt) - Len(st(x))
                 tempstr(x) = tempstr(x) + "-"
             Next
@@ -1389,7 +1346,6 @@ Partial Public Class multall
         PrintLine(3, line_break)
         letter_cell = ""
 
-        alignment1 = CStr(estno)
 
         Try
             For x = 0 To list.Items.Count - 1

@@ -18,10 +18,8 @@ Public Class single_alin
     Private Sub single1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles single1.Click
         ' SSbjct is indexed by hit number, with a slot for each listed hit. The per-block arrays
         ' below hold blocks 0 to 40 of one hit and grow when it has more.
-        Dim s, s1, s2, s3, s4, SSbjct(slist.Items.Count), SQuery As String
-        Dim dash, dach As String
-        Dim coun, coun1, coun2, h, ar, si As Integer
-        Dim nombre As Integer = -1
+        Dim s, s2, s4, SSbjct(slist.Items.Count) As String
+        Dim coun, h, ar, si As Integer
         Dim positionsubjectstart As Integer = -1
         Dim c As String
         Dim y As Integer
@@ -30,11 +28,10 @@ Public Class single_alin
         Dim qresushow As Boolean
         Dim query(40), qresu(40), grouh(40), grouh1(40) As String
         Dim gaps(40), grouh2(40), sub1(40), regroup(40), mqstart(40), qresu1(40), qres(40) As Integer
-        Dim position(100) As Integer
-        Dim go1, go2, namb, namb1 As Boolean
+        Dim go1, namb, namb1 As Boolean
         Dim datheader As String
         Dim ss, s01, sa, sakh, s6, s9, s34 As String
-        Dim s11, s12, s13, s14, s15, s16, s17, s18, s19, s5, s0, s7, s8, s10, s32 As String
+        Dim s11, s13, s14, s15, s16, s17, s18, s19, s5, s0, s7, s8, s10, s32 As String
 
         ' Files 1 to 3 are closed in the Finally at the end, however the handler ends.
         Try
@@ -215,7 +212,6 @@ Public Class single_alin
                                 ' than min, and only once: go1 is never set back to False in this
                                 ' handler.
                                 If Len(Mid(s, regroup(positionsubjectstart), mqstart(positionsubjectstart) - regroup(positionsubjectstart) + 1)) > min And go1 = False Then
-                                    nombre = nombre + 1
                                     go1 = True
                                     If qresu1(positionsubjectstart - 1) < qres(positionsubjectstart) And Len(SSbjct(coun)) < qres(positionsubjectstart) Then
                                         subjde = qres(positionsubjectstart) - qresu1(positionsubjectstart - 1) - 1
@@ -256,8 +252,6 @@ Public Class single_alin
                                     ElseIf qres(positionsubjectstart) < qresu1(positionsubjectstart - 1) And qresu1(positionsubjectstart) > qresu1(positionsubjectstart - 1) Then
                                         SSbjct(coun) += Mid(s, regroup(positionsubjectstart) + qresu1(positionsubjectstart - 1) + 1 - qres(positionsubjectstart), qresu1(positionsubjectstart) - qresu1(positionsubjectstart - 1))
                                     End If
-                                    SQuery = SSbjct(coun)
-                                    position(nombre) = coun
                                 End If
                             End If
                         End If
@@ -266,7 +260,6 @@ Public Class single_alin
                         s = LineInput(1) ' advance in the file
                     End If
                     ar = 0 : mq = 0 : b = 0 : y = 0 : subjde = 0 : x = 0
-                    go2 = False
                 End While
                 ' Leaving here keeps coun equal to the selected hit's number, and SSbjct(coun) is
                 ' read below under that index.
@@ -392,14 +385,12 @@ Public Class single_alin
     End Sub
 
     Private Sub sBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sBrowse.Click
-        Dim sr As FileStream
-        Dim readonlychecker As Boolean = True
         MessageBox.Show("Right click to open the file", "Notification")
         Try
             Dim openDlg As New OpenFileDialog
             openDlg.ShowReadOnly = True
             If openDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                If openDlg.ReadOnlyChecked = readonlychecker Then
+                If openDlg.ReadOnlyChecked Then
                     openDlg.OpenFile().Close()
                 End If
             End If
