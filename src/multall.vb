@@ -753,8 +753,8 @@ Partial Public Class multall
         Try
             ' Runs on every edit. Clearing the box or typing "-" alone raises FormatException, so
             ' the message shows and min keeps its old value. So does a number outside the Integer
-            ' range, which throws OverflowException on the assignment.
-            min = Convert.ToInt64(TextBox2.Text)
+            ' range, which throws OverflowException.
+            min = Convert.ToInt32(TextBox2.Text)
         Catch ex As FormatException
             MessageBox.Show("Error, you should enter an integer!!!")
         Catch ex As OverflowException
@@ -882,7 +882,7 @@ Partial Public Class multall
     Private Sub sim_l_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sim_l.TextChanged
         Try
             ' Same input rules as TextBox2.
-            similarity_limit = Convert.ToInt64(sim_l.Text)
+            similarity_limit = Convert.ToInt32(sim_l.Text)
         Catch ex As FormatException
             MessageBox.Show("Error, you should enter an integer!!!")
         Catch ex As OverflowException
@@ -893,7 +893,7 @@ Partial Public Class multall
     Private Sub min_p_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles min_p.TextChanged
         Try
             ' Same input rules as TextBox2.
-            minimum_percent = Convert.ToInt64(min_p.Text)
+            minimum_percent = Convert.ToInt32(min_p.Text)
         Catch ex As FormatException
             MessageBox.Show("Error, you should enter an integer!!!")
         Catch ex As OverflowException
@@ -1418,7 +1418,7 @@ Partial Public Class multall
     Private Sub SSTART_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SSTART.TextChanged
         Try
             ' Same input rules as TextBox2.
-            imstart = Convert.ToInt64(SSTART.Text)
+            imstart = Convert.ToInt32(SSTART.Text)
         Catch ex As FormatException
             MessageBox.Show("Error, you should enter an integer!!!")
         Catch ex As OverflowException

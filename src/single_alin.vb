@@ -7,7 +7,7 @@ Imports System.IO
 Public Class single_alin
     Inherits System.Windows.Forms.Form
     ''' <summary>
-    ''' test is the path of the query file read into datheader. min is the length an
+    ''' test is the path of the query file read into reference. min is the length an
     ''' opposite-orientation fragment must exceed to be merged.
     ''' </summary>
     Public test As String
@@ -29,7 +29,7 @@ Public Class single_alin
         Dim query(40), qresu(40), grouh(40), grouh1(40) As String
         Dim gaps(40), grouh2(40), sub1(40), regroup(40), mqstart(40), qresu1(40), qres(40) As Integer
         Dim go1, namb, namb1 As Boolean
-        Dim datheader As String
+        Dim reference As String
         Dim ss, s01, sa, sakh, s6, s9, s34 As String
         Dim s11, s13, s14, s15, s16, s17, s18, s19, s5, s0, s7, s8, s10, s32 As String
 
@@ -46,11 +46,11 @@ Public Class single_alin
         While (Not EOF(2)) AndAlso (Not Strings.Left(LineInput(2), 1) = ">")
         End While
 
-        ' The rest of the file is joined with no separators, so 1-based positions in datheader are
+        ' The rest of the file is joined with no separators, so 1-based positions in reference are
         ' query positions.
         While Not EOF(2)
             ss = LineInput(2)
-            datheader = datheader + ss
+            reference = reference + ss
         End While
         Try
             FileOpen(1, "\blast\test.out", OpenMode.Input)
@@ -267,7 +267,7 @@ Public Class single_alin
             End If
         End While
         'here is for printing in a html file
-        For ar = 1 To Len(datheader) - Len(SSbjct(coun))
+        For ar = 1 To Len(reference) - Len(SSbjct(coun))
             sakh = sakh & "-"
         Next ar
         ' The subject is padded with dashes to the query's length so both rows have the same
@@ -275,7 +275,7 @@ Public Class single_alin
         SSbjct(coun) = SSbjct(coun) & sakh
         ' Ruler with one character per query position and "|" at every tenth. A length of 25 gives
         ' nine "_", "|", nine "_", "|", five "_".
-        For si = 1 To Len(datheader)
+        For si = 1 To Len(reference)
             If si Mod 10 <> 0 Then
                 s32 = s32 & "_"
             Else
@@ -284,7 +284,7 @@ Public Class single_alin
         Next si
         ' From the second decade on, each ten positions take exactly ten characters. For 11 to 20
         ' that is 8 underscores and then "20", whose last digit sits under the ruler's "|" at 20.
-        For si = 1 To Len(datheader)
+        For si = 1 To Len(reference)
             If si Mod 10 = 0 Then
                 s01 = CStr(si)
                 s6 = s6 & s01
@@ -305,19 +305,19 @@ Public Class single_alin
         ' space as &nbsp.
         s6 = "<FONT COLOR=""Black""><TT>" & s6 & "<TT>" : s14 = "<FONT COLOR=""Blue""><TT>A<TT>" : s18 = "<FONT COLOR=""Red""><TT>C<TT>" : s15 = "<FONT COLOR=""Orange""><TT>T<TT>" : s16 = "<FONT COLOR=""Green""><TT>G<TT>" : s19 = "<FONT COLOR=""Black""><TT>&nbsp<TT>" : s0 = "<FONT COLOR=""Black""><BR>"
         PrintLine(3, s6) : PrintLine(3, s0) : PrintLine(3, s32) : PrintLine(3, s0)
-        For positionsubjectstart = 1 To Len(datheader)
-            If Mid(datheader, positionsubjectstart, 1) = "A" Then
+        For positionsubjectstart = 1 To Len(reference)
+            If Mid(reference, positionsubjectstart, 1) = "A" Then
                 s7 = s7 & s14
-            ElseIf Mid(datheader, positionsubjectstart, 1) = "C" Then
+            ElseIf Mid(reference, positionsubjectstart, 1) = "C" Then
                 s7 = s7 & s18
-            ElseIf Mid(datheader, positionsubjectstart, 1) = "T" Then
+            ElseIf Mid(reference, positionsubjectstart, 1) = "T" Then
                 s7 = s7 & s15
-            ElseIf Mid(datheader, positionsubjectstart, 1) = "G" Then
+            ElseIf Mid(reference, positionsubjectstart, 1) = "G" Then
                 s7 = s7 & s16
-            ElseIf Mid(datheader, positionsubjectstart, 1) = " " Then
+            ElseIf Mid(reference, positionsubjectstart, 1) = " " Then
                 s7 = s7 & s19
             Else
-                s8 = Mid(datheader, positionsubjectstart, 1)
+                s8 = Mid(reference, positionsubjectstart, 1)
                 s9 = "<FONT COLOR=""Black"">" & s8
                 s7 = s7 & s9
             End If
@@ -327,13 +327,13 @@ Public Class single_alin
         For positionsubjectstart = 1 To Len(SSbjct(coun))
             ' A subject letter is colored only where it equals the query letter at the same
             ' position. Mismatches, dashes and any other character are written in black.
-            If Mid(SSbjct(coun), positionsubjectstart, 1) = Mid(datheader, positionsubjectstart, 1) And Mid(SSbjct(coun), positionsubjectstart, 1) = "A" Then
+            If Mid(SSbjct(coun), positionsubjectstart, 1) = Mid(reference, positionsubjectstart, 1) And Mid(SSbjct(coun), positionsubjectstart, 1) = "A" Then
                 s10 = s10 & s14
-            ElseIf Mid(SSbjct(coun), positionsubjectstart, 1) = Mid(datheader, positionsubjectstart, 1) And Mid(SSbjct(coun), positionsubjectstart, 1) = "C" Then
+            ElseIf Mid(SSbjct(coun), positionsubjectstart, 1) = Mid(reference, positionsubjectstart, 1) And Mid(SSbjct(coun), positionsubjectstart, 1) = "C" Then
                 s10 = s10 & s18
-            ElseIf Mid(SSbjct(coun), positionsubjectstart, 1) = Mid(datheader, positionsubjectstart, 1) And Mid(SSbjct(coun), positionsubjectstart, 1) = "T" Then
+            ElseIf Mid(SSbjct(coun), positionsubjectstart, 1) = Mid(reference, positionsubjectstart, 1) And Mid(SSbjct(coun), positionsubjectstart, 1) = "T" Then
                 s10 = s10 & s15
-            ElseIf Mid(SSbjct(coun), positionsubjectstart, 1) = Mid(datheader, positionsubjectstart, 1) And Mid(SSbjct(coun), positionsubjectstart, 1) = "G" Then
+            ElseIf Mid(SSbjct(coun), positionsubjectstart, 1) = Mid(reference, positionsubjectstart, 1) And Mid(SSbjct(coun), positionsubjectstart, 1) = "G" Then
                 s10 = s10 & s16
             ElseIf Mid(SSbjct(coun), positionsubjectstart, 1) = " " Then
                 s10 = s10 & s19
