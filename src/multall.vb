@@ -83,8 +83,8 @@ Partial Public Class multall
         Dim st_all(1000) As String
         Dim estn(1000) As Integer
         Dim rad(1000) As String
-        Dim nccmin(100) As Integer
-        Dim nccmax(100) As String
+        Dim identity(100) As Integer
+        Dim identity_text(100) As String
         Dim maxsim, maxno, tare, maxgene As Integer
         Dim tempstr(1000) As String
         Dim stcountn As Integer
@@ -169,7 +169,7 @@ Partial Public Class multall
                     ' not read. The line always starts with a space (checked above), which clears nco
                     ' before any digit even when it was left True.
                     ' Example: " Identities = 45/50 (90%)" gives naswer 50 and, from the
-                    ' parenthesis, nccmin 90.
+                    ' parenthesis, identity 90.
                     For x = 1 To Len(look_for1)
                         ibase = Mid(look_for1, x, 1)
 
@@ -196,8 +196,8 @@ Partial Public Class multall
                         obase = Mid(look_for1, x, 1)
 
                         If Char.IsDigit(CChar(obase)) And ncss Then
-                            nccmax(psn + 1) = nccmax(psn + 1) + obase
-                            nccmin(psn + 1) = CInt(nccmax(psn + 1))
+                            identity_text(psn + 1) = identity_text(psn + 1) + obase
+                            identity(psn + 1) = CInt(identity_text(psn + 1))
                         End If
                         If Mid(look_for1, x, 1) = ")" Then
                             ncss = False
@@ -320,7 +320,7 @@ Partial Public Class multall
                         st(estno) = st(estno) + look_for2 + Mid(look_for1, nccstartap(psn), nccendan(psn) - nccstartap(psn) + 1) ' st would be initialized here
                         ' ncc sums percent times length and totlen sums length, which gives the
                         ' length-weighted identity below.
-                        ncc(estno) = ncc(estno) + nccmin(psn) * naswer(psn)
+                        ncc(estno) = ncc(estno) + identity(psn) * naswer(psn)
                         totlen(estno) = totlen(estno) + naswer(psn)
 
                     Else
@@ -367,7 +367,7 @@ Partial Public Class multall
 
                                 ' Only the first block, this branch and the last branch below add
                                 ' to ncc and totlen, so only they count towards the similarity.
-                                ncc(estno) = ncc(estno) + nccmin(psn) * naswer(psn)
+                                ncc(estno) = ncc(estno) + identity(psn) * naswer(psn)
                                 totlen(estno) = totlen(estno) + naswer(psn)
                             End If
 
@@ -430,7 +430,7 @@ Partial Public Class multall
                                     Next
                                 ElseIf qlen(psn) < ago(psn - 1) And ago(psn) > ago(psn - 1) Then
                                     st(estno) = st(estno) + Mid(look_for1, nccstartap(psn) + ago(psn - 1) + 1 - qlen(psn), ago(psn) - ago(psn - 1))
-                                    ncc(estno) = ncc(estno) + nccmin(psn) * naswer(psn)
+                                    ncc(estno) = ncc(estno) + identity(psn) * naswer(psn)
                                     totlen(estno) = totlen(estno) + naswer(psn)
                                 End If
                                 ' note holds an entry for each hit, and excepno rises at most once per hit.
@@ -488,9 +488,9 @@ Partial Public Class multall
                 nccstartn(i) = 0
                 mseq(i) = ""
                 naswer(i) = 0
-                nccmin(i) = 0
+                identity(i) = 0
                 qq(i) = ""
-                nccmax(i) = ""
+                identity_text(i) = ""
             Next
             excepn = 0
             exceptc = False
